@@ -160,9 +160,9 @@ Public Class Form1
             ' Both paths are quoted so that spaces survive. The shell replaces %1 with the
             ' right-clicked file.
             Dim xCmd2 As String = Dt & Path.Combine(Application.StartupPath, Application.ProductName) & Dt & " " & Dt & "%1" & Dt
-            Dim xSKey As String = RegGet(xExt) & "\command"
+            Dim xSKey As String = RegGet(xExt)
             If xSKey = "" Then Exit Sub
-            Dim key2 As RegistryKey = Registry.ClassesRoot.CreateSubKey(xSKey)
+            Dim key2 As RegistryKey = Registry.ClassesRoot.CreateSubKey(xSKey & "\command")
             key2.SetValue("", xCmd2)
             key2.Close()
         Catch ex As Exception
