@@ -241,6 +241,18 @@ Public Class Form1
         End Try
     End Function
 
+    Private Sub リンクの編集ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles リンクの編集ToolStripMenuItem.Click
+        ' The link is the label the menu was opened on; Cancel (an empty answer) leaves it as it was.
+        Dim lbl As LinkLabel = CType(ContextMenuStrip1.SourceControl, LinkLabel)
+        Dim i As Integer = Array.IndexOf(New LinkLabel() {LinkLabel1, LinkLabel2, LinkLabel3}, lbl)
+        Dim xName As String = InputBox("リンクの名前", "リンクの編集", lbl.Text)
+        If xName = "" Then Exit Sub
+        Dim xLink As String = InputBox("リンク先", "リンクの編集", Lnk(i))
+        If xLink = "" Then Exit Sub
+        lbl.Text = xName
+        Lnk(i) = xLink
+    End Sub
+
     Private Sub メモの削除ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles メモの削除ToolStripMenuItem.Click
         Dim Mr(2) As String, Ln(2) As String
         Dim wUrl As String = ""

@@ -63,9 +63,8 @@ Friend Module Ui
         Return file
     End Function
 
-    ''' <summary>Raises a control's event as Windows Forms does, through its protected On... method.</summary>
-    Friend Sub Raise(ByVal c As Control, ByVal method As String, ByVal e As EventArgs)
-        c.GetType().GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic,
-                              Nothing, {e.GetType()}, Nothing).Invoke(c, {e})
+    ''' <summary>Raises a control's event as Windows Forms does, through its protected On... method or WndProc.</summary>
+    Friend Sub Raise(ByVal c As Control, ByVal method As String, ByVal e As Object)
+        c.GetType().GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {e})
     End Sub
 End Module
