@@ -1,5 +1,6 @@
 Imports System.IO
 Imports System.Windows.Forms
+Imports Xunit
 
 ''' <summary>
 ''' Plays the user while the program runs its own modal windows: a WinForms Timer hands each step
@@ -49,6 +50,13 @@ Friend Module Ui
             vbCrLf & "<Sht-Memo>" & vbCrLf & Chr(2) & text & Chr(2) & String.Join(Chr(2), links) & Chr(2))
         ReDim Preserve b(999)
         Return b
+    End Function
+
+    ''' <summary>What LoadCmt reads from the last file the program was started on: text, targets, names.</summary>
+    Friend Function Saved() As String()
+        Dim text As String = "", targets(2) As String, names(2) As String
+        Assert.True(UraMemo.Main.LoadCmt(text, targets, names))
+        Return {text}.Concat(targets).Concat(names).ToArray()
     End Function
 
     ''' <summary>A new file of the given name: some bytes of its own, then the block if any.</summary>
