@@ -1,10 +1,7 @@
-Imports System.IO
-Imports Xunit
-
 Public Class MemoTests
     Private Const Question As String = "確認"
 
-    Private Shared Function Type(ByVal text As String) As Action(Of Windows.Forms.Form)
+    Private Shared Function Type(ByVal text As String) As Action(Of Form)
         Return Sub(f)
                    DirectCast(f, UraMemo.Form1).TextBox1.Text = text
                    f.Close()
@@ -36,7 +33,7 @@ Public Class MemoTests
     <Fact>
     Public Sub EraseCutsTheBlockAndClosesWithoutSaving()
         Dim file As String = NewFile("a.lnk", 1200, Block("元", "", "", "", "x", "y", "z"))
-        Dim clear As Action(Of Windows.Forms.Form) = Sub(f) DirectCast(f, UraMemo.Form1).メモの削除ToolStripMenuItem.PerformClick()
+        Dim clear As Action(Of Form) = Sub(f) DirectCast(f, UraMemo.Form1).メモの削除ToolStripMenuItem.PerformClick()
         Assert.Equal({"[ a ] のメモ書き", Question}, Run({file}, clear, Yes))
         Assert.Equal(1200, New FileInfo(file).Length)
         ' Without a block nothing is asked and nothing is cut.

@@ -1,6 +1,3 @@
-Imports Microsoft.Win32
-Imports Xunit
-
 ' test.runsettings points Mono's registry at a folder of the test run's own.
 Public Class RegistryTests
     <Fact>
@@ -9,7 +6,7 @@ Public Class RegistryTests
         Registry.ClassesRoot.CreateSubKey("lnkfile").Close()
         Try
             Dim checks As New List(Of Boolean), command As Object = Nothing
-            Dim click As Action(Of Windows.Forms.Form) =
+            Dim click As Action(Of Form) =
                 Sub(f)
                     Dim m As UraMemo.Form1 = f
                     checks.Add(m.St1.Checked)

@@ -1,7 +1,3 @@
-Imports System.IO
-Imports System.Windows.Forms
-Imports Xunit
-
 ''' <summary>
 ''' Plays the user while the program runs its own modal windows: a WinForms Timer hands each step
 ''' the newest visible window (the memo window, a MsgBox or an InputBox).

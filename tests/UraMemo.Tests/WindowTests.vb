@@ -1,6 +1,3 @@
-Imports System.IO
-Imports Xunit
-
 Public Class WindowTests
     <Fact>
     Public Sub NoArgumentShowsThePlainWindow()
@@ -10,7 +7,7 @@ Public Class WindowTests
     <Fact>
     Public Sub ShortcutShowsItsMemo()
         Dim shown As New List(Of String)
-        Dim look As Action(Of Windows.Forms.Form) = Sub(f)
+        Dim look As Action(Of Form) = Sub(f)
                                                         Dim m As UraMemo.Form1 = f
                                                         shown.AddRange({f.Text, m.TextBox1.Text, m.LinkLabel1.Text, m.LinkLabel2.Text, m.LinkLabel3.Text})
                                                         f.Close()
