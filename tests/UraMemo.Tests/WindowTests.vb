@@ -8,10 +8,10 @@ Public Class WindowTests
     Public Sub ShortcutShowsItsMemo()
         Dim shown As New List(Of String)
         Dim look As Action(Of Form) = Sub(f)
-                                                        Dim m As UraMemo.Form1 = f
-                                                        shown.AddRange({f.Text, m.TextBox1.Text, m.LinkLabel1.Text, m.LinkLabel2.Text, m.LinkLabel3.Text})
-                                                        f.Close()
-                                                    End Sub
+                                          Dim m As UraMemo.Form1 = f
+                                          shown.AddRange({f.Text, m.TextBox1.Text, m.LinkLabel1.Text, m.LinkLabel2.Text, m.LinkLabel3.Text})
+                                          f.Close()
+                                      End Sub
         ' A path split at its space, with the extension in capitals, as a shell may hand it on.
         Run(NewFile("my memo.LNK", 1200, Block("本文です", "a", "b", "c", "リンク1", "リンク2", "リンク3")).Split(" "c), look)
         ' A file without a block.
