@@ -133,6 +133,7 @@ Module Main
                         xSt.Position = xSt.Length - MemoLength
                     End If
                 Catch ex As Exception
+                    ErrMsg(ex.Message)
                     Exit Sub
                 End Try
 
@@ -160,6 +161,7 @@ Module Main
                             .Write(xByte, 0, xByte.Length)
                         End If
                     Catch ex As Exception
+                        ErrMsg(ex.Message)
                     Finally
                         .Close()
                     End Try

@@ -21,12 +21,16 @@ Public Class MemoTests
     End Sub
 
     <Fact>
-    Public Sub SaveWritesNothingOnNoUnchangedOrTooLong()
+    Public Sub SaveWritesNothingOnNoUnchangedTooLongOrLocked()
         Dim file As String = NewFile("a.lnk", 1200, Block("元", "", "", "", "x", "y", "z"))
         Dim before() As Byte = IO.File.ReadAllBytes(file)
         Assert.Equal({"[ a ] のメモ書き", Question}, Run({file}, Type("変更"), No))
         Assert.Equal({"[ a ] のメモ書き"}, Run({file}, Close))
         Assert.Equal({"[ a ] のメモ書き", Question, "エラー"}, Run({file}, Type(New String("長"c, 500)), Yes, Ok))
+        ' A file that can't be opened for writing is reported, not passed over.
+        Using lock As New FileStream(file, FileMode.Open, FileAccess.Read, FileShare.Read)
+            Assert.Equal({"[ a ] のメモ書き", Question, "エラー"}, Run({file}, Type("変更"), Yes, Ok))
+        End Using
         Assert.Equal(before, IO.File.ReadAllBytes(file))
     End Sub
 
