@@ -219,7 +219,8 @@ Public Class Form1
 
     ''' <summary>
     ''' Reads the default value of the extension key (its file type) and returns
-    ''' "&lt;type&gt;\shell\裏メモ". Returns "" if any step throws.
+    ''' "&lt;type&gt;\shell\裏メモ", or "&lt;extension&gt;\shell\裏メモ" when the type has no key.
+    ''' Returns "" if any step throws.
     ''' </summary>
     Private Function RegGet(ByVal xExt As String) As String
         Try
@@ -228,7 +229,7 @@ Public Class Form1
             xKey = Registry.ClassesRoot.OpenSubKey(xExt)
             Dim name As String = xKey.GetValue("")
             yKey = Registry.ClassesRoot.OpenSubKey(name)
-            If Not xKey Is Nothing Then
+            If Not yKey Is Nothing Then
                 typName = name
                 yKey.Close()
             End If

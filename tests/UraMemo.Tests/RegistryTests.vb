@@ -28,15 +28,23 @@ Public Class RegistryTests
     End Sub
 
     <Fact>
-    Public Sub ExtensionWithoutFileTypeGetsNothing()
-        Dim checked As Boolean = True
-        Assert.Equal({"裏メモ Ver1.0.0"}, Run({}, Sub(f)
-                                                    Dim m As UraMemo.Form1 = f
-                                                    m.St4.PerformClick()
-                                                    checked = m.St4.Checked
-                                                    f.Close()
-                                                End Sub))
-        Assert.False(checked)
-        Assert.Empty(Registry.ClassesRoot.GetSubKeyNames())
+    Public Sub MissingFileTypeKeyFallsBackToTheExtension()
+        ' .jpg names a file type that has no key of its own; .bmp has no key at all.
+        Registry.ClassesRoot.CreateSubKey(".jpg").SetValue("", "jpegfile")
+        Try
+            Dim checks As New List(Of Boolean)
+            Assert.Equal({"裏メモ Ver1.0.0"}, Run({}, Sub(f)
+                                                        Dim m As UraMemo.Form1 = f
+                                                        m.St3.PerformClick()
+                                                        m.St4.PerformClick()
+                                                        checks.AddRange({m.St3.Checked, m.St4.Checked})
+                                                        f.Close()
+                                                    End Sub))
+            Assert.Equal({True, False}, checks)
+            Assert.NotNull(Registry.ClassesRoot.OpenSubKey(".jpg\shell\裏メモ\command"))
+            Assert.Equal({".jpg"}, Registry.ClassesRoot.GetSubKeyNames())
+        Finally
+            Registry.ClassesRoot.DeleteSubKeyTree(".jpg")
+        End Try
     End Sub
 End Class
