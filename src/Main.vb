@@ -2,7 +2,7 @@ Module Main
     Public xFile As String
     Private Fm As Form1
     Private Const MemoLength As Integer = 1000 'ÉÅÉÇÇÃçÃÇÃí∑Ç≥
-    Private Const xHedder As String = CStr(vbCrLf & "<Sht-Memo>" & vbCrLf) 'ÉÅÉÇÇÃéØï ï∂éöóÒ
+    Private Const xHedder As String = vbCrLf & "<Sht-Memo>" & vbCrLf 'ÉÅÉÇÇÃéØï ï∂éöóÒ
     Private Const Ver As String = "裏メモ Ver1.0.0"
     Public Enc As System.Text.Encoding = System.Text.Encoding.GetEncoding("ISO-2022-JP")
     Public Lnk(2) As String
@@ -22,7 +22,6 @@ Module Main
         End If
         ' Lowercased so ".URL" and ".LNK" pass too; any other extension exits without a window.
         xEx = StrConv(System.IO.Path.GetExtension(xFile), VbStrConv.Lowercase)
-        ReDim zLnk(2), zLnkCm(2)
         If xEx <> ".url" And xEx <> ".lnk" Then Exit Sub
         LoadCmt(Cmt, zLnk, zLnkCm)
         With Fm
@@ -45,7 +44,6 @@ Module Main
         Dim xArv() As String
         Dim xSt As System.IO.FileStream
         Dim xPo As Long
-        Dim e As Exception
 
         If System.IO.File.Exists(xFile) = False Then Return False
 
@@ -90,7 +88,7 @@ Module Main
                     Return False
                 End If
 
-            Catch e
+            Catch ex As Exception
                 Return False
             Finally
                 .Close()
