@@ -4,18 +4,18 @@ Imports System.Drawing
 Imports Microsoft.Win32
 
 Public Class Form1
-    Public Dt As String = """"
+    Public Quote As String = """"
     ''' <summary>
     ''' Set after the memo is erased so that closing the form does not call SaveCmt again.
     ''' </summary>
-    Dim Cfg As Boolean
+    Dim Erased As Boolean
 
     ''' <summary>
     ''' Saves only while xFile exists and the memo has not just been erased.
     ''' </summary>
     Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         If File.Exists(xFile) Then
-            If Cfg = False Then SaveCmt()
+            If Erased = False Then SaveCmt()
         End If
     End Sub
 
@@ -159,7 +159,7 @@ Public Class Form1
         Try
             ' Both paths are quoted so that spaces survive. The shell replaces %1 with the
             ' right-clicked file.
-            Dim xCmd2 As String = Dt & Path.Combine(Application.StartupPath, Application.ProductName) & Dt & " " & Dt & "%1" & Dt
+            Dim xCmd2 As String = Quote & Path.Combine(Application.StartupPath, Application.ProductName) & Quote & " " & Quote & "%1" & Quote
             Dim xSKey As String = RegGet(xExt)
             If xSKey = "" Then Exit Sub
             Dim key2 As RegistryKey = Registry.ClassesRoot.CreateSubKey(xSKey & "\command")
@@ -184,15 +184,15 @@ Public Class Form1
     End Sub
 
     Private Sub CheckReg()
-        Dim xExt As String = RegGet(".lnk")
+        Dim xSKey As String = RegGet(".lnk")
         ' An empty path means the lookup failed, and it must not count as registered.
-        If Aru(xExt) = True AndAlso xExt <> "" Then St1.Checked = True Else St1.Checked = False
-        xExt = RegGet(".url")
-        If Aru(xExt) = True AndAlso xExt <> "" Then St2.Checked = True Else St2.Checked = False
-        xExt = RegGet(".jpg")
-        If Aru(xExt) = True AndAlso xExt <> "" Then St3.Checked = True Else St3.Checked = False
-        xExt = RegGet(".bmp")
-        If Aru(xExt) = True AndAlso xExt <> "" Then St4.Checked = True Else St4.Checked = False
+        If Aru(xSKey) = True AndAlso xSKey <> "" Then St1.Checked = True Else St1.Checked = False
+        xSKey = RegGet(".url")
+        If Aru(xSKey) = True AndAlso xSKey <> "" Then St2.Checked = True Else St2.Checked = False
+        xSKey = RegGet(".jpg")
+        If Aru(xSKey) = True AndAlso xSKey <> "" Then St3.Checked = True Else St3.Checked = False
+        xSKey = RegGet(".bmp")
+        If Aru(xSKey) = True AndAlso xSKey <> "" Then St4.Checked = True Else St4.Checked = False
     End Sub
 
     Private Sub St1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles St1.Click
@@ -255,14 +255,14 @@ Public Class Form1
     End Sub
 
     Private Sub メモの削除ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles メモの削除ToolStripMenuItem.Click
-        Dim Mr(2) As String, Ln(2) As String
-        Dim wUrl As String = ""
+        Dim xLnk(2) As String, xLnkCm(2) As String
+        Dim xCmt As String = ""
         ' Nothing is asked or cleared when no memo loads.
-        If Not LoadCmt(wUrl, Mr, Ln) Then Exit Sub
+        If Not LoadCmt(xCmt, xLnk, xLnkCm) Then Exit Sub
         Dim r As MsgBoxResult = MsgBox("めもの内容をクリアします。" & vbLf & "よろしいですか？", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "確認")
         If r <> MsgBoxResult.Yes Then Exit Sub
         EraseCmt()
-        Cfg = True
+        Erased = True
         Me.Dispose()
     End Sub
 
