@@ -237,8 +237,6 @@ Public Class Form1
             Return typName & "\shell\裏メモ"
         Catch ex As Exception
             RegGet = ""
-        Finally
-
         End Try
     End Function
 
